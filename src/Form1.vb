@@ -196,6 +196,8 @@ Public Class Form1
             ' no line.
             WorkingPanel.Controls.Remove(l.starthandle)
             WorkingPanel.Controls.Remove(l.endhandle)
+            l.starthandle.Dispose()
+            l.endhandle.Dispose()
         Next
         lines.Clear()
 
