@@ -41,7 +41,6 @@ Public Class Form1
     End Sub
 
     Private Sub Handle_Down(ByVal sender As Object, ByVal e As MouseEventArgs)
-        Dim picbox As PictureBox = CType(sender, PictureBox)
         If e.Button = Windows.Forms.MouseButtons.Left Then  '左クリックでドラッグ有効
             cur_dragged_line = Nothing
             For Each l As Line2D In lines
@@ -106,7 +105,6 @@ Public Class Form1
     End Sub
 
     Private Sub Handle_Up(ByVal sender As Object, ByVal e As MouseEventArgs)
-        Dim picbox As PictureBox = CType(sender, PictureBox)
         cur_dragged_line = Nothing
     End Sub
 
